@@ -16,7 +16,7 @@ namespace vbForm
 			timer.Tick += (sender, e) =>
 			{
 				timer.Stop();
-				var form = Form.ActiveForm ?? Application.OpenForms[0];
+				var form = Application.OpenForms[0];
 				try { job(form); } catch (Exception ex) { error = ex; }
 				form.Close();
 			};
