@@ -13,7 +13,7 @@ namespace vbForm
 
 		public frmForm() : base()
 		{
-			base.Load += frmCtl_Load;
+			base.Load += frmForm_Load;
 			base.Disposed += frmForm_Disposed;
 			base.MouseUp += subMouseUp;
 			//この呼び出しは、Windows Form デザイナで必要です。
@@ -90,7 +90,7 @@ namespace vbForm
 
 		private frmForm[] mactlFrm;
 		private int mintFrmCnt;
-		private void frmCtl_Load(
+		private void frmForm_Load(
 			System.Object sender,
 			System.EventArgs e
 		)
