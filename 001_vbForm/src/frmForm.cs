@@ -130,11 +130,9 @@ namespace vbForm
 			System.EventArgs e
 		)
 		{
-			int i;
-			int VBnt;
 			// Only runs when this form is disposed; mintFrmCnt is 0 until a click, so the loop is
 			// skipped and the null mactlFrm is never read.
-			for (i = 0, VBnt = mintFrmCnt - 1; i <= VBnt; i++)
+			for (int i = 0; i < mintFrmCnt; i++)
 			{
 				mactlFrm[i].Close();
 			}
