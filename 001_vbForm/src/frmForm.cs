@@ -114,9 +114,9 @@ namespace vbForm
 		)
 		{
 
-			// CopyArray keeps the existing children and grows the array by one each click, so with
+			// Array.Resize keeps the existing children and grows the array by one each click, so with
 			// 3 children open the array becomes length 4 and the new form goes at index 3.
-			mactlFrm = (frmForm[]) Microsoft.VisualBasic.CompilerServices.Utils.CopyArray(mactlFrm, new frmForm[mintFrmCnt + 1]);
+			Array.Resize(ref mactlFrm, mintFrmCnt + 1);
 			mactlFrm[mintFrmCnt] = new frmForm();
 			// The number is one-based: the first child of "VB Form" is titled "VB Form - 1".
 			mactlFrm[mintFrmCnt].Text = this.Text + " - " + (mintFrmCnt + 1);
