@@ -121,7 +121,7 @@ namespace vbForm
 			// The number is one-based: the first child of "VB Form" is titled "VB Form - 1".
 			mactlFrm[mintFrmCnt].Text = this.Text + " - " + (mintFrmCnt + 1);
 			mactlFrm[mintFrmCnt].Show();
-			mintFrmCnt = (mintFrmCnt + 1);
+			mintFrmCnt++;
 
 		}
 
