@@ -8,7 +8,8 @@ namespace vbForm
 {
 	public class frmFormTests
 	{
-		// Runs frmForm.Main and, once its window is up, hands that window to the job; then closes it.
+		// Runs frmForm.Main and, once its window is up, hands that window to the job; then closes it
+		// and any form that a failed job left open, so that the next test's Main can end.
 		static void RunMain(Action<Form> job)
 		{
 			Exception error = null;
@@ -18,7 +19,7 @@ namespace vbForm
 				timer.Stop();
 				var form = Application.OpenForms[0];
 				try { job(form); } catch (Exception ex) { error = ex; }
-				form.Close();
+				foreach (var open in Application.OpenForms.Cast<Form>().Reverse().ToArray()) open.Close();
 			};
 			timer.Start();
 			frmForm.Main();
